@@ -20,7 +20,7 @@
                     <img src="../Img/Icon_Print.jpg" alt="Print" title="Print Report" style="border: none;"
                         id="imgPrint" runat="server" class="NewButton" /></a>
                 <img id="imgbtnclose" alt="Close" title="Close" src="../img/Icon_Close.jpg" style="border: none;"
-                    onclick="" class="NewButton" />
+                    onclick="window.close();" class="NewButton" />
             </div>
         </div>
         <div id="previewPage" runat="server" style="width: 100%; margin-top: 100px">
