@@ -60,14 +60,14 @@ CONF
         /socket=tcp:127.0.0.1:$FCGI_PORT > "$RUN/fastcgi.log" 2>&1 &
     echo $! > "$RUN/fastcgi.pid"
     nginx -p "$RUN" -e "$RUN/error.log" -c "$RUN/nginx.conf"
-    for _ in $(seq 60); do curl -so /dev/null "http://127.0.0.1:$PORT/web.config" && break; sleep 1; done
+    for _ in $(seq 60); do curl -sfo /dev/null "$URL" && break; sleep 1; done
     echo "Open $URL"
 }
 
 test() {
     start
     PGPASSWORD=emr psql -q -h 127.0.0.1 -U emr -d emr -f tests/data.sql
-    SITE_URL="http://127.0.0.1:$PORT" dotnet test tests/EMR.Tests.vbproj
+    SITE_URL="http://127.0.0.1:$PORT" ERROR_LOG="$ROOT/src/App_Data/ErrorLog.txt" dotnet test tests/EMR.Tests.vbproj
 }
 
 "$@"
