@@ -56,7 +56,7 @@ http {
     }
 }
 CONF
-    PATH="$ROOT/stubs:$PATH" MONO_IOMAP=all nohup fastcgi-mono-server4 /applications=/:"$ROOT/src/" \
+    PATH="$ROOT/stubs:$PATH" nohup fastcgi-mono-server4 /applications=/:"$ROOT/src/" \
         /socket=tcp:127.0.0.1:$FCGI_PORT > "$RUN/fastcgi.log" 2>&1 &
     echo $! > "$RUN/fastcgi.pid"
     nginx -p "$RUN" -e "$RUN/error.log" -c "$RUN/nginx.conf"
