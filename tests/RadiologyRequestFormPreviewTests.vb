@@ -12,11 +12,12 @@ Public Class RadiologyRequestFormPreviewTests
         Dim html As String = Await GetPreviewAsync("P001")
         For Each expected In {"Mr. John Smith", ">Male <", ">07/03/1980 <", ">20/12/2026 <", "Pain in the right knee after a fall",
                               "1. Right side", "2. Compare with last year", ">Suspected fracture<", ">Soft tissue swelling<",
-                              "> X-Ray Knee AP/Lateral<", "> X-Ray Chest PA<", "> Tom Brown<", "Dr. Anna Lee", "Radiology",
+                              "> X-Ray Knee AP/Lateral<", "> X-Ray Chest PA<", "> Tom Brown<", "Dr. Anna Lee",
                               "<b> City Hospital</b>", "1 Main Street", "Old Town", "Springfield 12345",
                               "Phone:555-0100, E-mail:info@cityhospital.example, www.cityhospital.example"}
             Assert.Contains(expected, html)
         Next
+        Assert.Matches(">\s+Radiology\s+<", html)
         Assert.Matches("Printed Date \d\d/\d\d/\d{4} ", html)
     End Function
 
