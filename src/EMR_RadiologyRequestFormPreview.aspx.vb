@@ -101,7 +101,7 @@ Public Class EMR_RadiologyRequestFormPreview
             sbClinicalIndication.AppendLine("</tr>")
             If Not IsDBNull(dtLabRequestFormPatientMasterInfo.Rows(0)("LocalExam")) Then
                 sbClinicalIndication.AppendLine("<tr>")
-                sbClinicalIndication.AppendLine("<td colspan='2' style='padding-left:20px'>" & dtLabRequestFormPatientMasterInfo.Rows(0)("LocalExam") & " </td>")
+                sbClinicalIndication.AppendLine("<td colspan='2' style='padding-left:20px'>" & HttpUtility.HtmlEncode(dtLabRequestFormPatientMasterInfo.Rows(0)("LocalExam")) & " </td>")
                 sbClinicalIndication.AppendLine("</tr>")
             End If
             If dtLabRequestDetailFormPatientMasterInfo.Rows.Count > 0 Then
@@ -112,7 +112,7 @@ Public Class EMR_RadiologyRequestFormPreview
                 irow = 1
                 For Each drcRow As DataRow In dtLabRequestDetailFormPatientMasterInfo.Rows
                     sbClinicalIndication.AppendLine("<tr>")
-                    sbClinicalIndication.AppendLine("<td colspan='2' style='padding-left:20px'>" & irow & ". " & drcRow("Remarks") & "</td>")
+                    sbClinicalIndication.AppendLine("<td colspan='2' style='padding-left:20px'>" & irow & ". " & HttpUtility.HtmlEncode(drcRow("Remarks")) & "</td>")
                     sbClinicalIndication.AppendLine("</tr>")
                     irow = irow + 1
                 Next
@@ -126,7 +126,7 @@ Public Class EMR_RadiologyRequestFormPreview
                 irow = 1
                 For Each drcRow As DataRow In dtLabRequestFormPatientMasterInfo.Rows
                     sbClinicalIndication.AppendLine("<tr>")
-                    sbClinicalIndication.AppendLine("<td colspan='2' style='padding-left:20px'>" & drcRow("OtherDiag") & "</td>")
+                    sbClinicalIndication.AppendLine("<td colspan='2' style='padding-left:20px'>" & HttpUtility.HtmlEncode(drcRow("OtherDiag")) & "</td>")
                     sbClinicalIndication.AppendLine("</tr>")
 
                 Next

@@ -10,8 +10,8 @@ Public Class RadiologyRequestFormPreviewTests
     <Fact>
     Public Async Function ShowsEveryBlockFromTheDatabase() As Task
         Dim html As String = Await GetPreviewAsync("P001")
-        For Each expected In {"Mr. John Smith", ">Male <", ">07/03/1980 <", ">20/12/2026 <", "Pain in the right knee after a fall",
-                              "1. Right side", "2. Compare with last year", ">Suspected fracture<", ">Soft tissue swelling<",
+        For Each expected In {"Mr. John Smith", ">Male <", ">07/03/1980 <", ">20/12/2026 <", "Pain in the right knee after a fall &lt;2 days ago&gt; <",
+                              "1. Right side", "2. Compare with last year &lt;2025&gt;<", ">Suspected fracture &lt;tibia&gt;<", ">Soft tissue swelling<",
                               "> X-Ray Knee AP/Lateral<", "> X-Ray Chest PA<", "> Tom Brown<", "Dr. Anna Lee",
                               "<b> City Hospital</b>", "1 Main Street", "Old Town", "Springfield 12345",
                               "Phone:555-0100, E-mail:info@cityhospital.example, www.cityhospital.example"}

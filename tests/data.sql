@@ -11,8 +11,8 @@ INSERT INTO Patient VALUES ('P001', 'Mr', 'John Smith', 'M', '1980-03-07'), ('P0
 INSERT INTO Doctor VALUES ('D01', 'Anna Lee', 'Radiology');
 INSERT INTO Hospital VALUES ('H1', 'City Hospital', '1 Main Street', 'Old Town', 'Springfield 12345',
     '555-0100', 'info@cityhospital.example', 'www.cityhospital.example');
-INSERT INTO RadiologyRequest VALUES ('P001', 'V1', '1', '2026-12-20', 'Pain in the right knee after a fall', 'Tom Brown');
+INSERT INTO RadiologyRequest VALUES ('P001', 'V1', '1', '2026-12-20', 'Pain in the right knee after a fall <2 days ago>', 'Tom Brown');
 INSERT INTO RadiologyRequestDiagnosis (PtNo, VisitNo, ReqSlno, OtherDiag)
-    VALUES ('P001', 'V1', '1', 'Suspected fracture'), ('P001', 'V1', '1', 'Soft tissue swelling');
+    VALUES ('P001', 'V1', '1', 'Suspected fracture <tibia>'), ('P001', 'V1', '1', 'Soft tissue swelling');
 INSERT INTO RadiologyRequestTest (PtNo, VisitNo, ReqSlno, ProDesc, Remarks)
-    VALUES ('P001', 'V1', '1', 'X-Ray Knee AP/Lateral', 'Right side'), ('P001', 'V1', '1', 'X-Ray Chest PA', 'Compare with last year');
+    VALUES ('P001', 'V1', '1', 'X-Ray Knee AP/Lateral', 'Right side'), ('P001', 'V1', '1', 'X-Ray Chest PA', 'Compare with last year <2025>');
