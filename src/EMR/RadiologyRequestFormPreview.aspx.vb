@@ -18,7 +18,7 @@ Public Class EMR_RadiologyRequestFormPreview
         Try
             Dim strDOB As String
 
-            Dim objLabRequestBll As New RadiologyRequestFormBLL
+            Dim objRadiologyRequestBll As New RadiologyRequestFormBLL
             Dim objPatientBll As New PatientBLL
             Dim dtPatientInfo As New DataTable
             Dim objCriteria As New Criteria
@@ -61,7 +61,7 @@ Public Class EMR_RadiologyRequestFormPreview
             sbPtInfo.AppendLine("<td style='text-align:left'>" & strGender & " </td>")
             sbPtInfo.AppendLine("</tr>")
             strDOB = ""
-            strDOB = objLabRequestBll.GetPatientDOB(Request("Pt_No"))
+            strDOB = objRadiologyRequestBll.GetPatientDOB(Request("Pt_No"))
             If Not String.IsNullOrEmpty(strDOB) Then
                 sbPtInfo.AppendLine("<tr>")
                 sbPtInfo.AppendLine("<td>Date Of Birth</td>")
@@ -72,10 +72,10 @@ Public Class EMR_RadiologyRequestFormPreview
             sbPtInfo.AppendLine("</table>")
             divPtInfo.InnerHtml = sbPtInfo.ToString()
 
-            Dim dtLabRequestFormPatientMasterInfo As New DataTable
-            Dim dtLabRequestDetailFormPatientMasterInfo As New DataTable
-            dtLabRequestFormPatientMasterInfo = objLabRequestBll.GetSavedPatientRadiologyRequest(Request("Pt_No"), Request("VisitNo"), Request("ReqSlno"))
-            dtLabRequestDetailFormPatientMasterInfo = objLabRequestBll.GetSavedRadiologyTestsForPatient(Request("Pt_No"), Request("VisitNo"), Request("ReqSlno"))
+            Dim dtRadiologyRequestFormPatientMasterInfo As New DataTable
+            Dim dtRadiologyRequestDetailFormPatientMasterInfo As New DataTable
+            dtRadiologyRequestFormPatientMasterInfo = objRadiologyRequestBll.GetSavedPatientRadiologyRequest(Request("Pt_No"), Request("VisitNo"), Request("ReqSlno"))
+            dtRadiologyRequestDetailFormPatientMasterInfo = objRadiologyRequestBll.GetSavedRadiologyTestsForPatient(Request("Pt_No"), Request("VisitNo"), Request("ReqSlno"))
             '         ** - Appointment Date - **
 
             Dim sbActDate As New System.Text.StringBuilder
@@ -86,7 +86,7 @@ Public Class EMR_RadiologyRequestFormPreview
             sbActDate.AppendLine("</tr>")
             sbActDate.AppendLine("<tr>")
             sbActDate.AppendLine("<td></td>")
-            sbActDate.AppendLine("<td>" & dtLabRequestFormPatientMasterInfo.Rows(0)("Appdate") & " </td>")
+            sbActDate.AppendLine("<td>" & dtRadiologyRequestFormPatientMasterInfo.Rows(0)("Appdate") & " </td>")
             sbActDate.AppendLine("</tr>")
             sbActDate.AppendLine("</table>")
             divAdmitDate.InnerHtml = sbActDate.ToString()
@@ -99,18 +99,18 @@ Public Class EMR_RadiologyRequestFormPreview
             sbClinicalIndication.AppendLine("<td><b>Clinical Indication</b></td>")
             sbClinicalIndication.AppendLine("<td></td>")
             sbClinicalIndication.AppendLine("</tr>")
-            If Not IsDBNull(dtLabRequestFormPatientMasterInfo.Rows(0)("LocalExam")) Then
+            If Not IsDBNull(dtRadiologyRequestFormPatientMasterInfo.Rows(0)("LocalExam")) Then
                 sbClinicalIndication.AppendLine("<tr>")
-                sbClinicalIndication.AppendLine("<td colspan='2' style='padding-left:20px'>" & HttpUtility.HtmlEncode(dtLabRequestFormPatientMasterInfo.Rows(0)("LocalExam")) & " </td>")
+                sbClinicalIndication.AppendLine("<td colspan='2' style='padding-left:20px'>" & HttpUtility.HtmlEncode(dtRadiologyRequestFormPatientMasterInfo.Rows(0)("LocalExam")) & " </td>")
                 sbClinicalIndication.AppendLine("</tr>")
             End If
-            If dtLabRequestDetailFormPatientMasterInfo.Rows.Count > 0 Then
+            If dtRadiologyRequestDetailFormPatientMasterInfo.Rows.Count > 0 Then
                 sbClinicalIndication.AppendLine("<tr>")
                 sbClinicalIndication.AppendLine("<td colspan='2' style='padding-left:20px;font-weight: bold;text-decoration: underline;'>Procedure Remarks</td>")
                 sbClinicalIndication.AppendLine("</tr>")
                 Dim irow As Integer
                 irow = 1
-                For Each drcRow As DataRow In dtLabRequestDetailFormPatientMasterInfo.Rows
+                For Each drcRow As DataRow In dtRadiologyRequestDetailFormPatientMasterInfo.Rows
                     sbClinicalIndication.AppendLine("<tr>")
                     sbClinicalIndication.AppendLine("<td colspan='2' style='padding-left:20px'>" & irow & ". " & HttpUtility.HtmlEncode(drcRow("Remarks")) & "</td>")
                     sbClinicalIndication.AppendLine("</tr>")
@@ -118,13 +118,13 @@ Public Class EMR_RadiologyRequestFormPreview
                 Next
 
             End If
-            If dtLabRequestFormPatientMasterInfo.Rows.Count > 0 Then
+            If dtRadiologyRequestFormPatientMasterInfo.Rows.Count > 0 Then
                 sbClinicalIndication.AppendLine("<tr>")
                 sbClinicalIndication.AppendLine("<td colspan='2' style='padding-left:20px;font-weight: bold;text-decoration: underline;'>Diagnosis</td>")
                 sbClinicalIndication.AppendLine("</tr>")
                 Dim irow As Integer
                 irow = 1
-                For Each drcRow As DataRow In dtLabRequestFormPatientMasterInfo.Rows
+                For Each drcRow As DataRow In dtRadiologyRequestFormPatientMasterInfo.Rows
                     sbClinicalIndication.AppendLine("<tr>")
                     sbClinicalIndication.AppendLine("<td colspan='2' style='padding-left:20px'>" & HttpUtility.HtmlEncode(drcRow("OtherDiag")) & "</td>")
                     sbClinicalIndication.AppendLine("</tr>")
@@ -152,7 +152,7 @@ Public Class EMR_RadiologyRequestFormPreview
             sbPateintConcent.AppendLine("<td colspan='2' style='padding-left:20px;  padding-bottom: 5px;'> I hereby consent to having a Diagnostic Xray Examination: </td>")
             sbPateintConcent.AppendLine("</tr>")
 
-            For Each drcRow As DataRow In dtLabRequestDetailFormPatientMasterInfo.Rows
+            For Each drcRow As DataRow In dtRadiologyRequestDetailFormPatientMasterInfo.Rows
                 sbPateintConcent.AppendLine("<tr>")
                 sbPateintConcent.AppendLine("<td colspan='2' style='padding-left:20px'> " & drcRow("ProDesc") & "</td>")
                 sbPateintConcent.AppendLine("</tr>")
@@ -177,7 +177,7 @@ Public Class EMR_RadiologyRequestFormPreview
             sbExamination.AppendLine("<td></td>")
             sbExamination.AppendLine("</tr>")
 
-            For Each drcRow As DataRow In dtLabRequestDetailFormPatientMasterInfo.Rows
+            For Each drcRow As DataRow In dtRadiologyRequestDetailFormPatientMasterInfo.Rows
                 sbExamination.AppendLine("<tr>")
                 sbExamination.AppendLine("<td colspan='2' style='padding-left:20px'> " & drcRow("ProDesc") & "</td>")
                 sbExamination.AppendLine("</tr>")
@@ -190,7 +190,7 @@ Public Class EMR_RadiologyRequestFormPreview
             sbExamination.AppendLine("<td colspan='2' style='padding-right:20px;text-align:right'>Technician</td>")
             sbExamination.AppendLine("</tr>")
             sbExamination.AppendLine("<tr>")
-            sbExamination.AppendLine("<td colspan='2' style='padding-right:20px;text-align:right'> " & dtLabRequestFormPatientMasterInfo.Rows(0)("TechnisionName") & "</td>")
+            sbExamination.AppendLine("<td colspan='2' style='padding-right:20px;text-align:right'> " & dtRadiologyRequestFormPatientMasterInfo.Rows(0)("TechnisionName") & "</td>")
             sbExamination.AppendLine("</tr>")
             sbExamination.AppendLine("</table>")
             divExamination.InnerHtml = sbExamination.ToString()
