@@ -44,7 +44,6 @@ Public Class EMR_RadiologyRequestFormPreview
             sbPtInfo.AppendLine("<td>Sex</td>")
             sbPtInfo.AppendLine("<td style='width:2px'>:</td>")
             Dim strGender As String
-            strGender = ""
             Select Case dtPatientInfo.Rows(0)("PtGender")
                 Case "M"
                     strGender = "Male"
@@ -60,7 +59,6 @@ Public Class EMR_RadiologyRequestFormPreview
 
             sbPtInfo.AppendLine("<td style='text-align:left'>" & strGender & " </td>")
             sbPtInfo.AppendLine("</tr>")
-            strDOB = ""
             strDOB = objRadiologyRequestBll.GetPatientDOB(Request("Pt_No"))
             If Not String.IsNullOrEmpty(strDOB) Then
                 sbPtInfo.AppendLine("<tr>")
@@ -122,8 +120,6 @@ Public Class EMR_RadiologyRequestFormPreview
                 sbClinicalIndication.AppendLine("<tr>")
                 sbClinicalIndication.AppendLine("<td colspan='2' style='padding-left:20px;font-weight: bold;text-decoration: underline;'>Diagnosis</td>")
                 sbClinicalIndication.AppendLine("</tr>")
-                Dim irow As Integer
-                irow = 1
                 For Each drcRow As DataRow In dtRadiologyRequestFormPatientMasterInfo.Rows
                     sbClinicalIndication.AppendLine("<tr>")
                     sbClinicalIndication.AppendLine("<td colspan='2' style='padding-left:20px'>" & HttpUtility.HtmlEncode(drcRow("OtherDiag")) & "</td>")
